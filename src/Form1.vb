@@ -114,7 +114,7 @@ Public Class Form1
                     System.IO.Directory.CreateDirectory(ExtractDir & "\" & System.IO.Path.GetDirectoryName(theEntry.Name))
                 End If
 
-                outputStream = New System.IO.FileStream(ExtractDir & "\" & theEntry.Name, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+                outputStream = New System.IO.FileStream(ExtractDir & "\" & theEntry.Name, System.IO.FileMode.Create, System.IO.FileAccess.Write)
 
 
                 Dim size As Integer
