@@ -57,15 +57,23 @@ Public Class Form1
                 ' text would not show.
                 Me.Refresh()
 
-                My.Computer.Network.DownloadFile(LISTBOX.Items.Item(i), My.Application.Info.DirectoryPath & "current.zip")
-                Me.ToolStripStatusLabel2.Text = "extracting " & LISTBOX.Items.Item(i)
-                .PerformStep()
-                Me.Refresh()
-                ExtractArchive(My.Application.Info.DirectoryPath & "current.zip", My.Settings.theWoWaddonpath)
-                i += 1
-                ' The shared temp archive is removed after each add-on so the next download starts
-                ' without it.
-                IO.File.Delete(My.Application.Info.DirectoryPath & "current.zip")
+                Try
+                    My.Computer.Network.DownloadFile(LISTBOX.Items.Item(i), IO.Path.Combine(My.Application.Info.DirectoryPath, "current.zip"))
+                    Me.ToolStripStatusLabel2.Text = "extracting " & LISTBOX.Items.Item(i)
+                    .PerformStep()
+                    Me.Refresh()
+                    ExtractArchive(IO.Path.Combine(My.Application.Info.DirectoryPath, "current.zip"), My.Settings.theWoWaddonpath)
+                    i += 1
+                Catch ex As Exception
+                    ' A failed download or extraction stops the run and says so.
+                    Me.ToolStripStatusLabel2.Text = "failed updating " & LISTBOX.Items.Item(i) & ": " & ex.Message
+                    Cursor.Current = Cursors.Default
+                    Exit Sub
+                Finally
+                    ' The shared temp archive is removed after each add-on, also after a failure, so
+                    ' the next download starts without it.
+                    IO.File.Delete(IO.Path.Combine(My.Application.Info.DirectoryPath, "current.zip"))
+                End Try
             End While
         End With
         Me.ToolStripStatusLabel2.Text = "finished updating " & i & " addons"
@@ -97,55 +105,53 @@ Public Class Form1
 
         inputStream = New ICSharpCode.SharpZipLib.Zip.ZipInputStream(New System.IO.FileStream(zipFilename, System.IO.FileMode.Open, System.IO.FileAccess.Read))
 
-        theEntry = inputStream.GetNextEntry
+        Try
+            theEntry = inputStream.GetNextEntry
 
-        System.IO.Directory.CreateDirectory(ExtractDir)
+            System.IO.Directory.CreateDirectory(ExtractDir)
 
-        Do While Not theEntry Is Nothing
-            ' Every entry is checked before anything is created or written for it.
-            If Not IsInsideFolder(ExtractDir, ExtractDir & "\" & theEntry.Name) Then
-                ' entries that would land outside the target folder are skipped
-            ElseIf theEntry.IsDirectory Then
-                System.IO.Directory.CreateDirectory(ExtractDir & "\" & theEntry.Name)
-            Else
-                ' For a top-level file GetDirectoryName gives an empty string, so this checks the
-                ' target folder itself.
-                If Not System.IO.Directory.Exists(ExtractDir & "\" & System.IO.Path.GetDirectoryName(theEntry.Name)) Then
-                    System.IO.Directory.CreateDirectory(ExtractDir & "\" & System.IO.Path.GetDirectoryName(theEntry.Name))
+            Do While Not theEntry Is Nothing
+                ' Every entry is checked before anything is created or written for it.
+                If Not IsInsideFolder(ExtractDir, ExtractDir & "\" & theEntry.Name) Then
+                    ' entries that would land outside the target folder are skipped
+                ElseIf theEntry.IsDirectory Then
+                    System.IO.Directory.CreateDirectory(ExtractDir & "\" & theEntry.Name)
+                Else
+                    ' For a top-level file GetDirectoryName gives an empty string, so this checks the
+                    ' target folder itself.
+                    If Not System.IO.Directory.Exists(ExtractDir & "\" & System.IO.Path.GetDirectoryName(theEntry.Name)) Then
+                        System.IO.Directory.CreateDirectory(ExtractDir & "\" & System.IO.Path.GetDirectoryName(theEntry.Name))
+                    End If
+
+                    outputStream = New System.IO.FileStream(ExtractDir & "\" & theEntry.Name, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+
+
+                    Dim size As Integer
+                    Dim data(4096) As Byte
+                    size = inputStream.Read(data, 0, 4096)
+
+                    Do While size > 0
+                        outputStream.Write(data, 0, size)
+                        size = inputStream.Read(data, 0, 4096)
+                    Loop
+
+                    outputStream.Close()
                 End If
 
-                outputStream = New System.IO.FileStream(ExtractDir & "\" & theEntry.Name, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                ' A read error on the next entry is passed on to the caller, and files already
+                ' written stay in place.
+                theEntry = inputStream.GetNextEntry
 
-
-                Dim size As Integer
-                Dim data(4096) As Byte
-                size = inputStream.Read(data, 0, 4096)
-
-                Do While size > 0
-                    outputStream.Write(data, 0, size)
-                    size = inputStream.Read(data, 0, 4096)
-                Loop
-
-                outputStream.Close()
+            Loop
+        Finally
+            If Not inputStream Is Nothing Then
+                inputStream.Close()
             End If
 
-            ' A read error on the next entry ends extraction quietly, and files already written
-            ' stay in place.
-            Try
-                theEntry = inputStream.GetNextEntry
-            Catch ex As Exception
-                theEntry = Nothing
-            End Try
-
-        Loop
-
-        If Not inputStream Is Nothing Then
-            inputStream.Close()
-        End If
-
-        If Not outputStream Is Nothing Then
-            outputStream.Close()
-        End If
+            If Not outputStream Is Nothing Then
+                outputStream.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

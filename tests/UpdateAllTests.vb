@@ -37,6 +37,24 @@ Public Class UpdateAllTests
     End Sub
 
     <Fact>
+    Public Sub UpdateAllStopsAtAFileThatIsNoZipAndTheNextRunStartsClean()
+        Global.WoWAddonUpdater.My.MySettings.Default("theWoWaddonpath") = IO.Path.Combine(work, "AddOns")
+        IO.Directory.CreateDirectory(work)
+        IO.File.WriteAllText(IO.Path.Combine(work, "page.zip"), "<html>not found</html>")
+        Dim page As String = New Uri(IO.Path.Combine(work, "page.zip")).AbsoluteUri
+        IO.File.WriteAllLines("addonlist.txt", {page})
+        Using form As New Form1
+            form.Show()
+            form.BTNupdate.PerformClick()
+            Assert.StartsWith("failed updating " & page, form.ToolStripStatusLabel2.Text)
+
+            MakeZip("page.zip", "Alpha/Alpha.lua", "alpha")
+            form.BTNupdate.PerformClick()
+            Assert.Equal("finished updating 1 addons", form.ToolStripStatusLabel2.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UpdateAllWithAnEmptyListAsksForAddons()
         IO.File.WriteAllText("addonlist.txt", "")
         Using form As New Form1
