@@ -1,6 +1,6 @@
 Public Class Form1
 
-    Private Sub Form1_Load_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.ToolTip1.SetToolTip(Button1, "stop updating the selected item")
 
 
