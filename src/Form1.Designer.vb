@@ -25,7 +25,7 @@ Partial Class Form1
         Me.BTNupdate = New System.Windows.Forms.Button
         Me.BTNaddnew = New System.Windows.Forms.Button
         Me.TXTnewurl = New System.Windows.Forms.TextBox
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.BTNdelete = New System.Windows.Forms.Button
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
         Me.ToolStripStatusLabel2 = New System.Windows.Forms.ToolStripStatusLabel
         Me.ToolStripProgressBar1 = New System.Windows.Forms.ToolStripProgressBar
@@ -67,14 +67,14 @@ Partial Class Form1
         Me.TXTnewurl.Size = New System.Drawing.Size(402, 20)
         Me.TXTnewurl.TabIndex = 3
         '
-        'Button1
+        'BTNdelete
         '
-        Me.Button1.Location = New System.Drawing.Point(423, 195)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(72, 31)
-        Me.Button1.TabIndex = 4
-        Me.Button1.Text = "delete"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.BTNdelete.Location = New System.Drawing.Point(423, 195)
+        Me.BTNdelete.Name = "BTNdelete"
+        Me.BTNdelete.Size = New System.Drawing.Size(72, 31)
+        Me.BTNdelete.TabIndex = 4
+        Me.BTNdelete.Text = "delete"
+        Me.BTNdelete.UseVisualStyleBackColor = True
         '
         'StatusStrip1
         '
@@ -101,7 +101,7 @@ Partial Class Form1
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(507, 317)
         Me.Controls.Add(Me.StatusStrip1)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.BTNdelete)
         Me.Controls.Add(Me.TXTnewurl)
         Me.Controls.Add(Me.BTNaddnew)
         Me.Controls.Add(Me.BTNupdate)
@@ -121,7 +121,7 @@ Partial Class Form1
     Friend WithEvents BTNupdate As System.Windows.Forms.Button
     Friend WithEvents BTNaddnew As System.Windows.Forms.Button
     Friend WithEvents TXTnewurl As System.Windows.Forms.TextBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents BTNdelete As System.Windows.Forms.Button
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar

@@ -1,7 +1,7 @@
 Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.ToolTip1.SetToolTip(Button1, "stop updating the selected item")
+        Me.ToolTip1.SetToolTip(BTNdelete, "stop updating the selected item")
 
 
         If System.IO.File.Exists("addonlist.txt") Then
@@ -81,7 +81,7 @@ Public Class Form1
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub BTNdelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTNdelete.Click
         ' SelectedIndex is -1 when nothing is selected, and then nothing is removed.
         If Not Me.LISTBOX.SelectedIndex < 0 Then
             Dim i As Integer

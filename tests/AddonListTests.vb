@@ -14,7 +14,7 @@ Public Class AddonListTests
     Public Sub StartListsEveryLineOfTheFile()
         Using form = OpenForm("http://a/1.zip", "http://b/2.zip")
             Assert.Equal({"http://a/1.zip", "http://b/2.zip"}, form.LISTBOX.Items.Cast(Of String)())
-            Assert.Equal("stop updating the selected item", form.ToolTip1.GetToolTip(form.Button1))
+            Assert.Equal("stop updating the selected item", form.ToolTip1.GetToolTip(form.BTNdelete))
         End Using
     End Sub
 
@@ -43,7 +43,7 @@ Public Class AddonListTests
     Public Sub DeleteRemovesTheSelectedUrlAndRewritesTheFileInOrder()
         Using form = OpenForm("http://a/1.zip", "http://b/2.zip", "http://c/3.zip")
             form.LISTBOX.SelectedIndex = 1
-            form.Button1.PerformClick()
+            form.BTNdelete.PerformClick()
             Assert.Equal({"http://a/1.zip", "http://c/3.zip"}, form.LISTBOX.Items.Cast(Of String)())
             Assert.Equal({"http://a/1.zip", "http://c/3.zip"}, IO.File.ReadAllLines("addonlist.txt"))
         End Using
@@ -53,7 +53,7 @@ Public Class AddonListTests
     Public Sub DeleteWithNothingSelectedChangesNothing()
         Using form = OpenForm("http://a/1.zip", "http://b/2.zip")
             form.LISTBOX.SelectedIndex = -1
-            form.Button1.PerformClick()
+            form.BTNdelete.PerformClick()
             Assert.Equal(2, form.LISTBOX.Items.Count)
             Assert.Equal({"http://a/1.zip", "http://b/2.zip"}, IO.File.ReadAllLines("addonlist.txt"))
         End Using
